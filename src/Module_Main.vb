@@ -1,0 +1,270 @@
+Imports W10MPCL
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Public Class ControlPanelManager
+        Public Sub GetAllItems(ByVal ListViewName As ListView, ByVal ImageListName As ImageList)
+            Dim cp1 As Boolean
+            ' Any exception ends the listing without a message, and the items added so far
+            ' stay in the list.
+            Try
+                Dim CPAppletsKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(My.Resources.Control_Panel_Applet_Location)
+                If CPAppletsKey IsNot Nothing Then
+                    Dim ReadKey As String()
+                    ReadKey = CPAppletsKey.GetSubKeyNames()
+                    For Each vaLue As String In ReadKey
+                        ' The nine slots become the ListView columns in this order: 0 display
+                        ' name, 1 GUID, 2 InfoTip, 3 LocalizedString, 4 ApplicationName, 5
+                        ' category, 6 ShowInEnterpriseView, 7 DefaultIcon, 8 CLSID subkey
+                        ' default. Reordering them shifts every column.
+                        Dim CPApplet(8) As String
+                        ' Only subkeys whose names pass IsGUID are read. Other names are
+                        ' ignored.
+                        If W10MPCL.MyClsRegex.IsGUID(vaLue) Then
+                            CPApplet(1) = vaLue
+                            Dim CPAppletKey As Microsoft.Win32.RegistryKey = CPAppletsKey.OpenSubKey(vaLue)
+                            If CPAppletKey IsNot Nothing Then
+                                Dim ClassTitle As String = CPAppletKey.GetValue("", "").ToString
+                                ' An entry with an empty default value is skipped, even if its
+                                ' CLSID key holds data.
+                                If ClassTitle <> "" Then
+                                    Dim CPAppletKey1 As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(My.Resources.CLSID + vaLue)
+                                    If CPAppletKey1 IsNot Nothing Then
+                                        If CPAppletKey1 IsNot Nothing Then
+                                            CPApplet(2) = CPAppletKey1.GetValue("InfoTip", "").ToString
+                                            CPApplet(3) = CPAppletKey1.GetValue("LocalizedString", "").ToString
+                                            CPApplet(4) = CPAppletKey1.GetValue("System.ApplicationName", "").ToString
+                                            cp1 = HideCPApplet(CPApplet(4))
+
+                                            CPApplet(5) = CPAppletKey1.GetValue("System.ControlPanel.Category", "").ToString
+                                            CPApplet(6) = CPAppletKey1.GetValue("ShowInEnterpriseView", "").ToString
+                                            Dim CPAppletKey_Icon As Microsoft.Win32.RegistryKey = CPAppletKey1.OpenSubKey("DefaultIcon")
+                                            If CPAppletKey_Icon IsNot Nothing Then
+                                                CPApplet(7) = CPAppletKey_Icon.GetValue("", "").ToString
+                                            End If
+                                            Dim CPAppletKeyCLocation As Microsoft.Win32.RegistryKey = CPAppletKey1.OpenSubKey("CLSID")
+                                            If CPAppletKeyCLocation IsNot Nothing Then
+                                                CPApplet(8) = CPAppletKeyCLocation.GetValue("", "").ToString
+                                            End If
+                                        End If
+                                        If CPApplet(3) <> "" AndAlso CPApplet(3).StartsWith(My.Resources.At) Then
+                                            CPApplet(0) = GetResourceStringFromFile.GetResourceFromIndirectString(CPApplet(3))
+                                        End If
+                                        ' In Visual Basic, Nothing compares equal to "". So
+                                        ' this catches both an unresolved string and a slot
+                                        ' that was never set.
+                                        If CPApplet(0) = "" Then
+                                            CPApplet(0) = ClassTitle
+                                        End If
+                                        ' The group is looked up by name. If no group has that
+                                        ' name, the item is added without a group.
+                                        Dim item As New ListViewItem(CPApplet, ListViewName.Groups(GetFirstCategory(CPApplet(5))))
+                                        ' Only an InfoTip that starts with My.Resources.At
+                                        ' becomes a tooltip. A plain InfoTip appears only in
+                                        ' column 2.
+                                        If CPApplet(2) <> "" AndAlso CPApplet(2).StartsWith(My.Resources.At) Then
+                                            item.ToolTipText = GetResourceStringFromFile.GetResourceFromIndirectString(CPApplet(2))
+                                        End If
+
+                                        ' If the index part is not numeric, Convert.ToInt32
+                                        ' throws and the outer catch stops the whole listing.
+                                        ' An item without an icon keeps the default
+                                        ' ImageIndex.
+                                        Dim RE() As String = W10MPCL.MyClsIcon.SplitPathIndex(CPApplet(7))
+                                        If RE.Length = 2 Then
+                                            Dim ico As Icon = W10MPCL.MyClsIcon.ExtractSpecifiedSizeIconByDPI(RE(0), Convert.ToInt32(RE(1)), 32)
+                                            If ico IsNot Nothing Then
+                                                ImageListName.Images.Add(ico)
+                                                ' The new icon is the last image in the list, so its
+                                                ' index is Count - 1.
+                                                item.ImageIndex = ImageListName.Images.Count - 1
+                                            End If
+                                        End If
+                                        ' Items hidden by policy are shown in white on red.
+                                        If cp1 Then
+                                            item.BackColor = Color.Red
+                                            item.ForeColor = Color.White
+                                        End If
+                                        ListViewName.Items.Add(item)
+                                    End If
+                                End If
+                            End If
+                        End If
+                    Next
+                End If
+            Catch ex As Exception
+
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' Returns the first comma-separated category, for example "3,8" gives "3". An empty
+        ''' value gives My.Resources.Others, and My.Resources.Mixed is mapped to
+        ''' My.Resources.Others1.
+        ''' </summary>
+        Private Function GetFirstCategory(ByVal Category As String) As String
+            Dim n As String = My.Resources.Others
+            If Category <> "" Then
+                Dim cg1 As String = Category.Split(","c)(0)
+                If cg1 <> "" Then
+                    n = cg1
+                    If n = My.Resources.Mixed Then
+                        n = My.Resources.Others1
+                    End If
+                    Return n
+                End If
+            End If
+            Return n
+        End Function
+
+
+        Public Sub RunCPItem(ByVal ApplicationName As String, ByVal CommandLine As String, ByVal Hidden As Boolean)
+            Try
+                ' A hidden item is not launched by name. It falls back to its command line,
+                ' and an item with neither does nothing.
+                If ApplicationName <> "" AndAlso Not Hidden Then
+                    Process.Start(Environment.SystemDirectory + My.Resources.Bcl, My.Resources.ControlPanel + ApplicationName)
+                ElseIf CommandLine <> "" Then
+                    Shell(CommandLine)
+                End If
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+        End Sub
+
+        Default Public Property HideCPApplet(ByVal ApplicationName As String) As Boolean
+            Get
+                Try
+                    Dim PolicyKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies)
+                    ' The per-user list is consulted only when the Control_Panel flag under
+                    ' Policies equals My.Resources._1. Otherwise every item reads as not
+                    ' hidden.
+                    If PolicyKey IsNot Nothing AndAlso PolicyKey.GetValue(My.Resources.Control_Panel, "").ToString = My.Resources._1 Then
+                        Dim CPLKey As Microsoft.Win32.RegistryKey = PolicyKey.OpenSubKey(My.Resources.Control_Panel)
+                        Dim vaLueNames As String() = CPLKey.GetValueNames()
+                        For Each vaLueName As String In vaLueNames
+                            ' Names are matched without regard to case. A missing list key
+                            ' throws, and the catch turns that into False.
+                            If CPLKey.GetValue(vaLueName, "").ToString.ToLower = ApplicationName.ToLower Then
+                                Return True
+                            End If
+                        Next
+                    End If
+                Catch ex As Exception
+
+                End Try
+                Return False
+            End Get
+            Set(value As Boolean)
+                Try
+                    Dim PolicyKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies + My.Resources.Control_Panel)
+                    If PolicyKey IsNot Nothing Then
+                        If value Then
+                            ' The new value name starts at count + 1 and moves up until it is
+                            ' unused. For example, with names "1", "2" and "4", it tries 4 and
+                            ' then uses 5.
+                            Dim NewSubkeyCounts As Int32 = PolicyKey.GetValueNames().Length + 1
+                            While PolicyKey.GetValue(NewSubkeyCounts.ToString()) IsNot Nothing
+                                NewSubkeyCounts += 1
+                            End While
+                            Dim NewSubKey As String = NewSubkeyCounts.ToString()
+                            PolicyKey.SetValue(NewSubKey, ApplicationName)
+                            Dim CPLKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies, True)
+                            If CPLKey IsNot Nothing Then
+                                ' The flag is written as a DWORD 1 so that the getter starts
+                                ' reading the list.
+                                CPLKey.SetValue(My.Resources.Control_Panel, 1)
+                            End If
+                        Else
+                            Dim vaLueNames As String() = PolicyKey.GetValueNames()
+                            Dim appletKey As Int32 = 0
+                            While appletKey < vaLueNames.Length
+                                Dim vaLueName As String = vaLueNames(appletKey)
+                                ' Every value matching the name is removed. The flag stays set
+                                ' even when the list becomes empty.
+                                If PolicyKey.GetValue(vaLueName).ToString.ToLower = ApplicationName.ToLower Then
+                                    PolicyKey.DeleteValue(vaLueName, False)
+                                End If
+                                appletKey += 1
+                            End While
+                        End If
+                    End If
+                    ' Explorer is restarted after every set, including when nothing matched.
+                    W10MPCL.RefreshSettings.RestartExplorer()
+                Catch ex As Exception
+
+                End Try
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Removes only the NameSpace link under HKLM, and the CLSID registration in HKCR
+        ''' remains. If the delete right is missing, the key's permission is changed first.
+        ''' Returns False on any failure.
+        ''' </summary>
+        Public Function DeleteItem(ByVal ClassID As String) As Boolean
+            Try
+                If W10MPCL.RegistryPermission.CanDeleteRegistryKey(Microsoft.Win32.Registry.LocalMachine, My.Resources.Software_Microsoft_Windows_CurrentVersion_Explorer_ControlPanel_NameSpace + ClassID) OrElse W10MPCL.RegistryPermission.ChangeRegistryKeyPermission(Microsoft.Win32.Registry.LocalMachine, My.Resources.Software_Microsoft_Windows_CurrentVersion_Explorer_ControlPanel_NameSpace + ClassID, False, True) Then
+                    ' With False, a key that is already gone does not throw.
+                    Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(My.Resources.Software_Microsoft_Windows_CurrentVersion_Explorer_ControlPanel_NameSpace + ClassID, False)
+                    Return True
+                End If
+            Catch ex As Exception
+            End Try
+            Return False
+        End Function
+
+        Public Property NoControlPanel As Boolean
+            Get
+                ' An absent value reads as False.
+                Return W10MPCL.OperateRegistry.REG_DWORD_Boolean_GetValue(Microsoft.Win32.Registry.CurrentUser, My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies, My.Resources.NoControlPanel, False, False)
+            End Get
+            Set(value As Boolean)
+                W10MPCL.OperateRegistry.REG_DWORD_Boolean_SetValue(Microsoft.Win32.Registry.CurrentUser, My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies, My.Resources.NoControlPanel, value, True, False)
+            End Set
+        End Property
+
+
+        ''' <summary>
+        ''' Writes the CLSID entry first and the NameSpace link last. GetAllItems lists an item
+        ''' only once the link exists. Exceptions reach the caller.
+        ''' </summary>
+        Public Sub AddCPApplets(ByVal ClassID As String, Title As String, InfoTip As String, Icon As String, CommandLine As String, Optional Category As String = "-1")
+            Dim CPAppletKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(My.Resources.CLSID + ClassID)
+            If CPAppletKey IsNot Nothing Then
+                CPAppletKey.SetValue("", Title)
+                CPAppletKey.SetValue("InfoTip", InfoTip)
+                ' Category is written only when it differs from My.Resources.Empty.
+                If Category <> My.Resources.Empty Then CPAppletKey.SetValue("System.ControlPanel.Category", Category)
+
+                Dim CPAppletIconKey As Microsoft.Win32.RegistryKey = CPAppletKey.CreateSubKey("DefaultIcon")
+                If CPAppletIconKey IsNot Nothing Then
+                    CPAppletIconKey.SetValue("", Icon)
+                End If
+
+                Dim CPAppletLoaction As Microsoft.Win32.RegistryKey = CPAppletKey.CreateSubKey("Shell\Open\command")
+                If CPAppletLoaction IsNot Nothing Then
+                    ' Stored as ExpandString so that environment variables in the command
+                    ' expand when it runs.
+                    CPAppletLoaction.SetValue("", CommandLine, Microsoft.Win32.RegistryValueKind.ExpandString)
+                End If
+
+                Dim CPAppletLink As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(My.Resources.Software_Microsoft_Windows_CurrentVersion_Explorer_ControlPanel_NameSpace + ClassID)
+                If CPAppletLink IsNot Nothing Then
+                    CPAppletLink.SetValue("", Title)
+                End If
+            End If
+
+        End Sub
+
+    End Class
+End Class
+
+Module Module_Main
+    Public configKeyName As String = W10MPCL.SoftwareInfo.SubProgramRegistryConfigKey
+    Public appTitle As String = My.Application.Info.Title
+    Sub Main()
+        W10MPCL.FormSetting.SubMainStart(Of frmMain)()
+    End Sub
+
+End Module
