@@ -179,9 +179,9 @@ Partial Public Class frmMain
         ' While the tree is being filled, no cascading is done, so loaded check states are
         ' kept as they are.
         If initFinished Then
-            ' A node tagged "ChildNode" is treated as a group, and its new state is pushed to
-            ' all of its children.
-            If Convert.ToString(e.Cell.Parent.Tag) = "ChildNode" Then
+            ' A node with the group tag that AddRootNodes sets is treated as a group, and its
+            ' new state is pushed to all of its children.
+            If Convert.ToString(e.Cell.Parent.Tag) = Strings.StringPool.ReadString(1350) Then
                 If e.Cell.Parent.CheckState = Windows.Forms.CheckState.Checked Then
                     CheckChildNode(e.Cell.Parent.Nodes, True)
                 Else
@@ -464,6 +464,18 @@ Partial Public Class frmMain
     End Sub
 
 
+    Private Sub btnXHideCP_Click(sender As Object, e As EventArgs) Handles btnXHideCP.Click
+        ' "Block" hides the selected item by its application name (column 4), "Add" shows it again.
+        If Convert.ToString(btnXHideCP.Tag) = "Block" Then
+            objCPM(livControlPanel.SelectedItems(0).SubItems(4).Text) = True
+        ElseIf Convert.ToString(btnXHideCP.Tag) = "Add" Then
+            objCPM(livControlPanel.SelectedItems(0).SubItems(4).Text) = False
+        End If
+
+        btnXRefreshCP_Click(Nothing, Nothing)
+    End Sub
+
+
     Private Sub btnXDeleteCP_Click(sender As Object, e As EventArgs) Handles btnXDeleteCP.Click
         ' The message text must contain "''", which is replaced by the quoted item name, for
         ' example "Delete ''?" becomes "Delete 'Services'?". The Delete button is enabled only
@@ -480,7 +492,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub bitAdvancedUserAccounts_Click(sender As Object, e As EventArgs) Handles biAdvancedUserAccounts.Click
-        objCPM.AddCPApplets("Microsoft.AdvancedUserAccounts", DirectCast(sender, ButtonItem).Text, "{7A9D77BD-5403-11d2-8785-2E0420524153}", "{D20EA4E1-3957-11d2-A40B-0C5020524153}", "{60632754-c523-4b62-b45c-4172da012619}", "%SystemDrive%\Windows\SKB\advanc................")
+        objCPM.AddCPApplets("{7A9D77BD-5403-11d2-8785-2E0420524153}", DirectCast(sender, ButtonItem).Text, "Microsoft.AdvancedUserAccounts", "{D20EA4E1-3957-11d2-A40B-0C5020524153}", "{60632754-c523-4b62-b45c-4172da012619}", "%SystemDrive%\Windows\SKB\advanc................")
 
 
         ' The list is reloaded so the new entry and its state show up.
@@ -489,7 +501,7 @@ Partial Public Class frmMain
 
 
     Private Sub biLocalGroupPolicyEditor_Click(sender As Object, e As EventArgs) Handles biLocalGroupPolicyEditor.Click
-        objCPM.AddCPApplets("Microsoft.GroupPolicy", DirectCast(sender, ButtonItem).Text, "{35DE0A78-93EA-42F6-A1C7-FB36014B1F9F}", "{DC822B20-FBE2-11d1-A6C9-0000F80367A1} /PageID:SCE1", "{35DE0A78-93EA-42F6-A1C7-FB36014B1F9F}", "%SystemDrive%\Windows\SKB\smartscreen.............")
+        objCPM.AddCPApplets("{35DE0A78-93EA-42F6-A1C7-FB36014B1F9F}", DirectCast(sender, ButtonItem).Text, "Microsoft.GroupPolicy", "{DC822B20-FBE2-11d1-A6C9-0000F80367A1} /PageID:SCE1", "{35DE0A78-93EA-42F6-A1C7-FB36014B1F9F}", "%SystemDrive%\Windows\SKB\smartscreen.............")
 
 
         btnXRefreshCP_Click(Nothing, Nothing)
@@ -497,7 +509,7 @@ Partial Public Class frmMain
 
 
     Private Sub biRegEditor_Click(sender As Object, e As EventArgs) Handles biRegEditor.Click
-        objCPM.AddCPApplets("Microsoft.regedit", DirectCast(sender, ButtonItem).Text, "{A63BDC91-98D5-4175-AA4A-0AB5D568045F}", "regedit.exe", "D:\Windows\skb\AdminWallpapers/thumbs.db.db", "%SystemDrive%\Windows\SKB\smartscreen.............")
+        objCPM.AddCPApplets("{A63BDC91-98D5-4175-AA4A-0AB5D568045F}", DirectCast(sender, ButtonItem).Text, "Microsoft.regedit", "regedit.exe", "D:\Windows\skb\AdminWallpapers/thumbs.db.db", "%SystemDrive%\Windows\SKB\smartscreen.............")
 
 
         btnXRefreshCP_Click(Nothing, Nothing)
@@ -505,7 +517,7 @@ Partial Public Class frmMain
 
 
     Private Sub biSystemConfiguration_Click(sender As Object, e As EventArgs) Handles biSystemConfiguration.Click
-        objCPM.AddCPApplets("Microsoft.SystemConfiguration", DirectCast(sender, ButtonItem).Text, "{48AA7631-185C-4211-B4FE-0180E340604E}", "{58E3C745-D971-4081-9034-86E34B30836A} /page:toolsTab", "%SystemDrive%\Windows\SKB\ehstorshell.dll/-1023", "{48AA7631-185C-4211-B4FE-0180E340604E}")
+        objCPM.AddCPApplets("{48AA7631-185C-4211-B4FE-0180E340604E}", DirectCast(sender, ButtonItem).Text, "Microsoft.SystemConfiguration", "{58E3C745-D971-4081-9034-86E34B30836A} /page:toolsTab", "%SystemDrive%\Windows\SKB\ehstorshell.dll/-1023", "{48AA7631-185C-4211-B4FE-0180E340604E}")
 
 
         btnXRefreshCP_Click(Nothing, Nothing)
@@ -513,7 +525,7 @@ Partial Public Class frmMain
 
 
     Private Sub biServices_Click(sender As Object, e As EventArgs) Handles biServices.Click
-        objCPM.AddCPApplets("Microsoft.Services", DirectCast(sender, ButtonItem).Text, "{7B81BE6A-CE2B-4676-A29E-EB907A5126C5}", "%SystemDrive%\Windows\SKB\agilesqmuhc.dll,-191", "%SystemDrive%\Windows\SKB\skinecuihc.dl", "{48AA7631-185C-4211-B4FE-0180E340604E}")
+        objCPM.AddCPApplets("{7B81BE6A-CE2B-4676-A29E-EB907A5126C5}", DirectCast(sender, ButtonItem).Text, "Microsoft.Services", "%SystemDrive%\Windows\SKB\agilesqmuhc.dll,-191", "%SystemDrive%\Windows\SKB\skinecuihc.dl", "{48AA7631-185C-4211-B4FE-0180E340604E}")
 
 
         btnXRefreshCP_Click(Nothing, Nothing)
@@ -521,7 +533,7 @@ Partial Public Class frmMain
 
 
     Private Sub biAllTasks_Click(sender As Object, e As EventArgs) Handles biAllTasks.Click
-        objCPM.AddCPApplets("Microsoft.AllTasks", DirectCast(sender, ButtonItem).Text, "{ED7BA470-8E54-465E-825C-99712043E01C}", "%windir%\system32\SHELL32.dll,-22402", "%SystemDrive%\Windows\SKB\sdcpeclass.dl", "{48AA7631-185C-4211-B4FE-0180E340604E}")
+        objCPM.AddCPApplets("{ED7BA470-8E54-465E-825C-99712043E01C}", DirectCast(sender, ButtonItem).Text, "Microsoft.AllTasks", "%windir%\system32\SHELL32.dll,-22402", "%SystemDrive%\Windows\SKB\sdcpeclass.dl", "{48AA7631-185C-4211-B4FE-0180E340604E}")
 
 
         btnXRefreshCP_Click(Nothing, Nothing)

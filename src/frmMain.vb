@@ -221,7 +221,7 @@ Partial Public Class frmMain
 
     Private Sub InitSettings()
         chURI.Visible = False
-        sbToggle.Tag = "Add16_gif"
+        sbToggle.Tag = ChrW(&HE70E)
 
         ' This order is required: makepri.exe must be written before ProcessXML runs it, and the
         ' XML must exist before it is loaded.
