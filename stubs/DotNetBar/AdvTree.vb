@@ -131,6 +131,15 @@ Namespace DevComponents.AdvTree
             End Get
         End Property
 
+        ' The width left for the rows; Mono counts a shown vertical scroll bar in ClientSize.
+        Private ReadOnly Property ViewWidth As Integer
+            Get
+                Dim w As Integer = ClientSize.Width
+                If VerticalScroll.Visible AndAlso w >= Width Then w -= SystemInformation.VerticalScrollBarWidth
+                Return w
+            End Get
+        End Property
+
         Private Function RowHeight(n As Node) As Integer
             Return If(n.Height > 0, n.Height, Math.Max(Font.Height + 4, BoxSize + 2)) + _nodeSpacing
         End Function
@@ -182,9 +191,9 @@ Namespace DevComponents.AdvTree
                 End If
             Next
             If last < 0 Then
-                spans(0) = New Rectangle(0, 0, ClientSize.Width, 0)
-            ElseIf x < ClientSize.Width Then
-                spans(last) = New Rectangle(spans(last).X, 0, spans(last).Width + ClientSize.Width - x, 0)
+                spans(0) = New Rectangle(0, 0, ViewWidth, 0)
+            ElseIf x < ViewWidth Then
+                spans(last) = New Rectangle(spans(last).X, 0, spans(last).Width + ViewWidth - x, 0)
             End If
             Return spans
         End Function
@@ -269,17 +278,17 @@ Namespace DevComponents.AdvTree
             Dim top As Integer = headerH + AutoScrollPosition.Y
             For Each n As Node In VisibleRows()
                 Dim h As Integer = RowHeight(n)
-                If top + h > headerH AndAlso top < ClientSize.Height Then PaintRow(g, n, New Rectangle(dx, top, ClientSize.Width, h), spans)
+                If top + h > headerH AndAlso top < ClientSize.Height Then PaintRow(g, n, New Rectangle(dx, top, ViewWidth, h), spans)
                 top += h
             Next
             If headerH > 0 Then
-                g.FillRectangle(SystemBrushes.Control, 0, 0, ClientSize.Width, headerH)
+                g.FillRectangle(SystemBrushes.Control, 0, 0, ViewWidth, headerH)
                 For Each kv As KeyValuePair(Of Integer, Rectangle) In spans
                     Dim r As New Rectangle(kv.Value.X + dx, 0, kv.Value.Width, headerH)
                     TextRenderer.DrawText(g, _columns(kv.Key).Text, Font, New Rectangle(r.X + 4, 0, r.Width - 8, headerH), SystemColors.ControlText, TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or TextFormatFlags.SingleLine)
                     g.DrawLine(SystemPens.ControlDark, r.Right - 1, 2, r.Right - 1, headerH - 3)
                 Next
-                g.DrawLine(SystemPens.ControlDark, 0, headerH - 1, ClientSize.Width, headerH - 1)
+                g.DrawLine(SystemPens.ControlDark, 0, headerH - 1, ViewWidth, headerH - 1)
             End If
         End Sub
 
