@@ -240,32 +240,6 @@ Namespace DevComponents.AdvTree
         Private Shared Sub ToggleCheck(n As Node)
             n.CheckState = If(n.CheckState = CheckState.Checked, CheckState.Unchecked, CheckState.Checked)
         End Sub
-
-        Protected Overrides Function IsInputKey(keyData As Keys) As Boolean
-            Select Case keyData
-                Case Keys.Up, Keys.Down, Keys.Left, Keys.Right
-                    Return True
-            End Select
-            Return MyBase.IsInputKey(keyData)
-        End Function
-
-        ' Up and Down move the selection, Left and Right collapse and expand, Space checks.
-        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
-            MyBase.OnKeyDown(e)
-            Dim rows As List(Of Node) = VisibleRows()
-            If rows.Count = 0 Then Return
-            Dim i As Integer = rows.IndexOf(_selected)
-            Select Case e.KeyCode
-                Case Keys.Up
-                    SelectedNode = rows(Math.Max(0, i - 1))
-                Case Keys.Down
-                    SelectedNode = rows(Math.Min(rows.Count - 1, i + 1))
-                Case Keys.Left, Keys.Right
-                    If _selected IsNot Nothing AndAlso _selected.Nodes.Count > 0 Then _selected.Expanded = (e.KeyCode = Keys.Right)
-                Case Keys.Space
-                    If _selected IsNot Nothing AndAlso _selected.CheckBoxVisible Then ToggleCheck(_selected)
-            End Select
-        End Sub
 #End Region
 
 #Region "Painting"
