@@ -5,14 +5,15 @@ Partial Public Class frmMain
     Public Class ControlPanelManager
         Public Sub GetAllItems(ByVal ListViewName As ListView, ByVal ImageListName As ImageList)
             Dim cp1 As Boolean
-            ' Any exception ends the listing without a message, and the items added so far
-            ' stay in the list.
+            ' An item that can't be read is skipped with its error shown, and the listing goes
+            ' on; an error reading the NameSpace key itself is shown and ends the listing.
             Try
-                Dim CPAppletsKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(My.Resources.Control_Panel_Applet_Location)
+                Using CPAppletsKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(My.Resources.Control_Panel_Applet_Location)
                 If CPAppletsKey IsNot Nothing Then
                     Dim ReadKey As String()
                     ReadKey = CPAppletsKey.GetSubKeyNames()
                     For Each vaLue As String In ReadKey
+                        Try
                         ' The nine slots become the ListView columns in this order: 0 display
                         ' name, 1 GUID, 2 InfoTip, 3 LocalizedString, 4 ApplicationName, 5
                         ' category, 6 ShowInEnterpriseView, 7 DefaultIcon, 8 CLSID subkey
@@ -22,13 +23,13 @@ Partial Public Class frmMain
                         ' ignored.
                         If W10MPCL.MyClsRegex.IsGUID(vaLue) Then
                             CPApplet(1) = vaLue
-                            Dim CPAppletKey As Microsoft.Win32.RegistryKey = CPAppletsKey.OpenSubKey(vaLue)
+                            Using CPAppletKey As Microsoft.Win32.RegistryKey = CPAppletsKey.OpenSubKey(vaLue)
                             If CPAppletKey IsNot Nothing Then
                                 Dim ClassTitle As String = CPAppletKey.GetValue("", "").ToString
                                 ' An entry with an empty default value is skipped, even if its
                                 ' CLSID key holds data.
                                 If ClassTitle <> "" Then
-                                    Dim CPAppletKey1 As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(My.Resources.CLSID + vaLue)
+                                    Using CPAppletKey1 As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(My.Resources.CLSID + vaLue)
                                     If CPAppletKey1 IsNot Nothing Then
                                         If CPAppletKey1 IsNot Nothing Then
                                             CPApplet(2) = CPAppletKey1.GetValue("InfoTip", "").ToString
@@ -38,14 +39,16 @@ Partial Public Class frmMain
 
                                             CPApplet(5) = CPAppletKey1.GetValue("System.ControlPanel.Category", "").ToString
                                             CPApplet(6) = CPAppletKey1.GetValue("ShowInEnterpriseView", "").ToString
-                                            Dim CPAppletKey_Icon As Microsoft.Win32.RegistryKey = CPAppletKey1.OpenSubKey("DefaultIcon")
+                                            Using CPAppletKey_Icon As Microsoft.Win32.RegistryKey = CPAppletKey1.OpenSubKey("DefaultIcon")
                                             If CPAppletKey_Icon IsNot Nothing Then
                                                 CPApplet(7) = CPAppletKey_Icon.GetValue("", "").ToString
                                             End If
-                                            Dim CPAppletKeyCLocation As Microsoft.Win32.RegistryKey = CPAppletKey1.OpenSubKey("CLSID")
+                                            End Using
+                                            Using CPAppletKeyCLocation As Microsoft.Win32.RegistryKey = CPAppletKey1.OpenSubKey("CLSID")
                                             If CPAppletKeyCLocation IsNot Nothing Then
                                                 CPApplet(8) = CPAppletKeyCLocation.GetValue("", "").ToString
                                             End If
+                                            End Using
                                         End If
                                         If CPApplet(3) <> "" AndAlso CPApplet(3).StartsWith(My.Resources.At) Then
                                             CPApplet(0) = GetResourceStringFromFile.GetResourceFromIndirectString(CPApplet(3))
@@ -67,7 +70,7 @@ Partial Public Class frmMain
                                         End If
 
                                         ' If the index part is not numeric, Convert.ToInt32
-                                        ' throws and the outer catch stops the whole listing.
+                                        ' throws and the item is skipped with its error shown.
                                         ' An item without an icon keeps the default
                                         ' ImageIndex.
                                         Dim RE() As String = W10MPCL.MyClsIcon.SplitPathIndex(CPApplet(7))
@@ -87,13 +90,19 @@ Partial Public Class frmMain
                                         End If
                                         ListViewName.Items.Add(item)
                                     End If
+                                    End Using
                                 End If
                             End If
+                            End Using
                         End If
+                        Catch ex As Exception
+                            MessageBox.Show(ex.Message)
+                        End Try
                     Next
                 End If
+                End Using
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message)
             End Try
         End Sub
 
@@ -135,12 +144,12 @@ Partial Public Class frmMain
         Default Public Property HideCPApplet(ByVal ApplicationName As String) As Boolean
             Get
                 Try
-                    Dim PolicyKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies)
+                    Using PolicyKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies)
                     ' The per-user list is consulted only when the Control_Panel flag under
                     ' Policies equals My.Resources._1. Otherwise every item reads as not
                     ' hidden.
                     If PolicyKey IsNot Nothing AndAlso PolicyKey.GetValue(My.Resources.Control_Panel, "").ToString = My.Resources._1 Then
-                        Dim CPLKey As Microsoft.Win32.RegistryKey = PolicyKey.OpenSubKey(My.Resources.Control_Panel)
+                        Using CPLKey As Microsoft.Win32.RegistryKey = PolicyKey.OpenSubKey(My.Resources.Control_Panel)
                         Dim vaLueNames As String() = CPLKey.GetValueNames()
                         For Each vaLueName As String In vaLueNames
                             ' Names are matched without regard to case. A missing list key
@@ -149,7 +158,9 @@ Partial Public Class frmMain
                                 Return True
                             End If
                         Next
+                        End Using
                     End If
+                    End Using
                 Catch ex As Exception
 
                 End Try
@@ -157,7 +168,7 @@ Partial Public Class frmMain
             End Get
             Set(value As Boolean)
                 Try
-                    Dim PolicyKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies + My.Resources.Control_Panel)
+                    Using PolicyKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies + My.Resources.Control_Panel)
                     If PolicyKey IsNot Nothing Then
                         If value Then
                             ' The new value name starts at count + 1 and moves up until it is
@@ -169,12 +180,13 @@ Partial Public Class frmMain
                             End While
                             Dim NewSubKey As String = NewSubkeyCounts.ToString()
                             PolicyKey.SetValue(NewSubKey, ApplicationName)
-                            Dim CPLKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies, True)
+                            Using CPLKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies, True)
                             If CPLKey IsNot Nothing Then
                                 ' The flag is written as a DWORD 1 so that the getter starts
                                 ' reading the list.
                                 CPLKey.SetValue(My.Resources.Control_Panel, 1)
                             End If
+                            End Using
                         Else
                             Dim vaLueNames As String() = PolicyKey.GetValueNames()
                             Dim appletKey As Int32 = 0
@@ -189,10 +201,11 @@ Partial Public Class frmMain
                             End While
                         End If
                     End If
+                    End Using
                     ' Explorer is restarted after every set, including when nothing matched.
                     W10MPCL.RefreshSettings.RestartExplorer()
                 Catch ex As Exception
-
+                    MessageBox.Show(ex.Message)
                 End Try
             End Set
         End Property
@@ -230,30 +243,34 @@ Partial Public Class frmMain
         ''' only once the link exists. Exceptions reach the caller.
         ''' </summary>
         Public Sub AddCPApplets(ByVal ClassID As String, Title As String, InfoTip As String, Icon As String, CommandLine As String, Optional Category As String = "-1")
-            Dim CPAppletKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(My.Resources.CLSID + ClassID)
+            Using CPAppletKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(My.Resources.CLSID + ClassID)
             If CPAppletKey IsNot Nothing Then
                 CPAppletKey.SetValue("", Title)
                 CPAppletKey.SetValue("InfoTip", InfoTip)
                 ' Category is written only when it differs from My.Resources.Empty.
                 If Category <> My.Resources.Empty Then CPAppletKey.SetValue("System.ControlPanel.Category", Category)
 
-                Dim CPAppletIconKey As Microsoft.Win32.RegistryKey = CPAppletKey.CreateSubKey("DefaultIcon")
+                Using CPAppletIconKey As Microsoft.Win32.RegistryKey = CPAppletKey.CreateSubKey("DefaultIcon")
                 If CPAppletIconKey IsNot Nothing Then
                     CPAppletIconKey.SetValue("", Icon)
                 End If
+                End Using
 
-                Dim CPAppletLoaction As Microsoft.Win32.RegistryKey = CPAppletKey.CreateSubKey("Shell\Open\command")
+                Using CPAppletLoaction As Microsoft.Win32.RegistryKey = CPAppletKey.CreateSubKey("Shell\Open\command")
                 If CPAppletLoaction IsNot Nothing Then
                     ' Stored as ExpandString so that environment variables in the command
                     ' expand when it runs.
                     CPAppletLoaction.SetValue("", CommandLine, Microsoft.Win32.RegistryValueKind.ExpandString)
                 End If
+                End Using
 
-                Dim CPAppletLink As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(My.Resources.Software_Microsoft_Windows_CurrentVersion_Explorer_ControlPanel_NameSpace + ClassID)
+                Using CPAppletLink As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(My.Resources.Software_Microsoft_Windows_CurrentVersion_Explorer_ControlPanel_NameSpace + ClassID)
                 If CPAppletLink IsNot Nothing Then
                     CPAppletLink.SetValue("", Title)
                 End If
+                End Using
             End If
+            End Using
 
         End Sub
 

@@ -163,6 +163,7 @@ Partial Public Class frmMain
                 ShowHelpTip.ToastNotification(Me, [FooterText], 3000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
 
 

@@ -264,7 +264,7 @@ Partial Public Class frmMain
         End If
 
         If resorucefile <> "" Then
-            Dim pProcess As New Process()
+            Using pProcess As New Process()
             pProcess.StartInfo.UseShellExecute = False
             pProcess.StartInfo.RedirectStandardOutput = True
             pProcess.StartInfo.CreateNoWindow = True
@@ -275,6 +275,7 @@ Partial Public Class frmMain
             pProcess.Start()
             ' ProcessXML loads tempXML right after this returns, so the dump must finish first.
             pProcess.WaitForExit()
+            End Using
         End If
     End Sub
 

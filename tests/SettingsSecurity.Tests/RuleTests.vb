@@ -35,13 +35,16 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub GetAllItemsStopsAtAnIconWithANonNumericIndex()
+    Public Sub GetAllItemsSkipsAnIconWithANonNumericIndexShowingTheErrorAndListsTheRest()
         Const bad As String = "{0d1e2f30-0000-4000-8000-00000000000c}"
         AddItem(bad, "Bad icon", "", "", "shell.dll,abc")
         Try
             Dim names As String() = Registry.LocalMachine.OpenSubKey(NameSpaceKey).GetSubKeyNames()
-            Dim before As Integer = names.TakeWhile(Function(n) Not n.Equals(bad, StringComparison.OrdinalIgnoreCase)).Count(Function(n) W10MPCL.MyClsRegex.IsGUID(n))
-            Assert.Equal(before, List().Items.Count)
+            Dim others As Integer = names.Count(Function(n) W10MPCL.MyClsRegex.IsGUID(n)) - 1
+            Dim view As ListView = Nothing
+            Assert.NotEmpty(AnswerMessageBox("OK", Sub() view = List()))
+            Assert.Equal(others, view.Items.Count)
+            Assert.Null(FindItem(view, bad))
         Finally
             RemoveItem(bad)
         End Try
@@ -59,16 +62,17 @@ Public Class RuleTests
     <Fact>
     Public Sub HidingTakesTheNextFreeNameAndUnhidingRemovesEveryMatch()
         SetDisallowCPL(0, "A", "B")
-        Dim list As RegistryKey = Registry.CurrentUser.OpenSubKey(PolicyKey & "DisallowCPL", True)
-        list.DeleteValue("2")
-        list.SetValue("3", "b")
-        list.SetValue("4", "C")
+        ' Opened anew after each change: under Mono, closing a key empties every other open key of its path.
+        Dim list As Func(Of RegistryKey) = Function() Registry.CurrentUser.OpenSubKey(PolicyKey & "DisallowCPL", True)
+        list().DeleteValue("2")
+        list().SetValue("3", "b")
+        list().SetValue("4", "C")
         manager("New") = True
-        Assert.Equal("New", list.GetValue("5"))
+        Assert.Equal("New", list().GetValue("5"))
         Assert.Equal(1, Registry.CurrentUser.OpenSubKey(PolicyKey).GetValue("DisallowCPL"))
         manager("c") = True
         manager("C") = False
-        Assert.Equal({"1", "3", "5"}, list.GetValueNames().OrderBy(Function(n) n).ToArray())
+        Assert.Equal({"1", "3", "5"}, list().GetValueNames().OrderBy(Function(n) n).ToArray())
     End Sub
 
     <Fact>
