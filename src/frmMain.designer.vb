@@ -665,4 +665,55 @@ Partial Class frmMain
 
     End Sub
 
+    Friend WithEvents rbHide As System.Windows.Forms.RadioButton
+    Friend WithEvents rbShowOnly As System.Windows.Forms.RadioButton
+    Friend WithEvents btnXHide As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnXShowOnly As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnXRestore As DevComponents.DotNetBar.ButtonX
+    Private WithEvents tbxFind As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents TimerFindText As System.Windows.Forms.Timer
+    Friend WithEvents btnxExecute As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents SuperTabControl1 As DevComponents.DotNetBar.SuperTabControl
+    Friend WithEvents SuperTabControlPanel1 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents stiSettings As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel2 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents livControlPanel As System.Windows.Forms.ListView
+    Friend WithEvents CHDefault As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHKey As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHInfoTip As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHLocalizedString As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHApplicationName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHCategory As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHTasksFileUrl As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHDefaultIcon As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHCommand As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents cbNoControlPanel As System.Windows.Forms.CheckBox
+    Friend WithEvents lblRedTip As System.Windows.Forms.Label
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents btnXRefreshCP As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnXDeleteCP As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnXHideCP As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnXAddCP As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents biAdvancedUserAccounts As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents biLocalGroupPolicyEditor As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents biRegEditor As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents biSystemConfiguration As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents biServices As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents biAllTasks As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnXExecuteCP As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents stiControlPanel As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents ilCP As System.Windows.Forms.ImageList
+    Friend WithEvents btnXOpenSettings As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnXOpenCP As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents BalloonTip1 As DevComponents.DotNetBar.BalloonTip
+    Friend WithEvents atSettingItems As DevComponents.AdvTree.AdvTree
+    Friend WithEvents chName As DevComponents.AdvTree.ColumnHeader
+    Friend WithEvents chURI As DevComponents.AdvTree.ColumnHeader
+    Friend WithEvents chStatus As DevComponents.AdvTree.ColumnHeader
+    Friend WithEvents NodeConnector1 As DevComponents.AdvTree.NodeConnector
+    Friend WithEvents ElementStyle1 As DevComponents.DotNetBar.ElementStyle
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents sbToggle As DevComponents.DotNetBar.Controls.SymbolBox
 End Class
