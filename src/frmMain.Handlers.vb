@@ -14,7 +14,7 @@ Partial Public Class frmMain
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub btnXHide_Click(sender As Object, e As EventArgs) Handles btnXHide.Click
-        Dim value__1 As String = ""
+        Dim pageList As String = ""
 
 
         For Each parentNode As Node In atSettingItems.Nodes
@@ -25,15 +25,15 @@ Partial Public Class frmMain
                 If item.Visible AndAlso item.Checked Then
                     ' Cells(1) holds the full URI, but the policy lists bare page names, so
                     ' "ms-settings:display" becomes "display".
-                    Dim value__2 As String = item.Cells(1).Text.Replace("ms-settings:", "")
+                    Dim pageName As String = item.Cells(1).Text.Replace("ms-settings:", "")
 
 
                     ' The first name goes in without a separator, so the list never starts
                     ' with an empty entry.
-                    If value__1 = "" Then
-                        value__1 = value__2
+                    If pageList = "" Then
+                        pageList = pageName
                     Else
-                        value__1 = value__1 & "|" & value__2
+                        pageList = pageList & "|" & pageName
                     End If
 
 
@@ -44,15 +44,15 @@ Partial Public Class frmMain
 
         ' With nothing checked, the value is deleted rather than written as an empty list,
         ' which gives the same result as Restore.
-        If value__1 = "" Then
-            OperateRegistry.REG_DeleteValue(Registry.LocalMachine, [regKey], [valueName])
-            ShowHelpTip.ToastNotification(Me, [ApplyText], 5000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
+        If pageList = "" Then
+            OperateRegistry.REG_DeleteValue(Registry.LocalMachine, regKey, valueName)
+            ShowHelpTip.ToastNotification(Me, ApplyText, 5000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
         Else
             ' With "display" and "about" checked, the value written is
             ' "SettingsPageVisibility:hide:display|about".
-            value__1 = "SettingsPageVisibility:hide:" + value__1
-            OperateRegistry.REG_SZ_SetValue(Registry.LocalMachine, [regKey], [valueName], value__1, False)
-            ShowHelpTip.ToastNotification(Me, [ErrorText], 5000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
+            pageList = "SettingsPageVisibility:hide:" + pageList
+            OperateRegistry.REG_SZ_SetValue(Registry.LocalMachine, regKey, valueName, pageList, False)
+            ShowHelpTip.ToastNotification(Me, HideAppliedMessage, 5000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
         End If
 
 
@@ -61,25 +61,25 @@ Partial Public Class frmMain
 
 
     ''' <summary>
-    ''' Show only the selected settings pages inWindows 10
+    ''' Show only the selected settings pages in Windows 10
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub btnXShowOnly_Click(sender As Object, e As EventArgs) Handles btnXShowOnly.Click
-        Dim value__1 As String = ""
+        Dim pageList As String = ""
 
 
         For Each parentNode As Node In atSettingItems.Nodes
             For Each item As Node In parentNode.Nodes
                 If item.Visible AndAlso item.Checked Then
-                    Dim value__2 As String = item.Cells(1).Text.Replace("ms-settings:", "")
+                    Dim pageName As String = item.Cells(1).Text.Replace("ms-settings:", "")
 
 
-                    If value__1 = "" Then
-                        value__1 = value__2
+                    If pageList = "" Then
+                        pageList = pageName
                     Else
-                        value__1 = value__1 & "|" & value__2
+                        pageList = pageList & "|" & pageName
                     End If
 
 
@@ -88,15 +88,15 @@ Partial Public Class frmMain
         Next
 
 
-        If value__1 = "" Then
-            OperateRegistry.REG_DeleteValue(Registry.LocalMachine, [regKey], [valueName])
-            ShowHelpTip.ToastNotification(Me, [ApplyText], 5000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
+        If pageList = "" Then
+            OperateRegistry.REG_DeleteValue(Registry.LocalMachine, regKey, valueName)
+            ShowHelpTip.ToastNotification(Me, ApplyText, 5000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
         Else
             ' With "network" and "about" checked, the value written is
             ' "SettingsPageVisibility:showonly:network|about".
-            value__1 = "SettingsPageVisibility:showonly:" + value__1
-            OperateRegistry.REG_SZ_SetValue(Registry.LocalMachine, [regKey], [valueName], value__1, False)
-            ShowHelpTip.ToastNotification(Me, [ShowOnlyAppliedMessage], 5000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
+            pageList = "SettingsPageVisibility:showonly:" + pageList
+            OperateRegistry.REG_SZ_SetValue(Registry.LocalMachine, regKey, valueName, pageList, False)
+            ShowHelpTip.ToastNotification(Me, ShowOnlyAppliedMessage, 5000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
         End If
 
 
@@ -111,8 +111,8 @@ Partial Public Class frmMain
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub btnXRestore_Click(sender As Object, e As EventArgs) Handles btnXRestore.Click
-        If MessageBox.Show(InfoText, appTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
-            OperateRegistry.REG_DeleteValue(Registry.LocalMachine, [regKey], [valueName])
+        If MessageBox.Show(RestoreConfirmMessage, appTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
+            OperateRegistry.REG_DeleteValue(Registry.LocalMachine, regKey, valueName)
 
 
             rbHide.Checked = True
@@ -120,47 +120,47 @@ Partial Public Class frmMain
             GetAllSettingsPages()
 
 
-            ShowHelpTip.ToastNotification(Me, [CancelText], 5000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
+            ShowHelpTip.ToastNotification(Me, RestoredMessage, 5000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
         End If
     End Sub
 
 
     ''' <summary>
-    ''' Run selected seetings page
+    ''' Run selected settings page
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub btnXLaunch_Click(sender As Object, e As EventArgs) Handles btnxExecute.Click
+    Private Sub btnxExecute_Click(sender As Object, e As EventArgs) Handles btnxExecute.Click
         Try
             ' Double-clicking the tree reaches this directly, bypassing the disabled button,
             ' so a missing node or an empty URI lands in the Catch and nothing happens.
-            Process.Start(DirectCast(atSettingItems.SelectedNode, Node).Cells(1).Text)
+            Process.Start(atSettingItems.SelectedNode.Cells(1).Text)
         Catch ex As Exception
         End Try
     End Sub
 
 
     ''' <summary>
-    ''' Create shortcuts of selected seetings page
+    ''' Create shortcuts of selected settings page
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub btnxCreateShortcut_Click(sender As Object, e As EventArgs) Handles btnxCreateShortcut.Click
         Try
-            Dim selectedNode = DirectCast(atSettingItems.SelectedNode, Node)
+            Dim selectedNode = atSettingItems.SelectedNode
 
 
             Dim sURL = selectedNode.Cells(1).Text
-            Dim str2 = selectedNode.Text
+            Dim pageName = selectedNode.Text
 
 
             ' The shortcut is a .url file named after the node text, for example "Display.url"
             ' on the desktop, which points at the page URI. The toast shows only when
             ' CreateShortcut reports success.
-            If Shortcut.CreateShortcut(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString() & "\" & str2 & ".url", "URL", sURL, System.Environment.SystemDirectory & "\SHELL32.dll", 316, "", "", Keys.None, ProcessWindowStyle.Normal, False) Then
-                ShowHelpTip.ToastNotification(Me, [FooterText], 3000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
+            If Shortcut.CreateShortcut(Environment.GetFolderPath(Environment.SpecialFolder.Desktop) & "\" & pageName & ".url", "URL", sURL, System.Environment.SystemDirectory & "\SHELL32.dll", 316, "", "", Keys.None, ProcessWindowStyle.Normal, False) Then
+                ShowHelpTip.ToastNotification(Me, ShortcutCreatedMessage, 3000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -202,12 +202,12 @@ Partial Public Class frmMain
 
 
         ' Runs even during loading, so the buttons match whatever the tree ends up showing.
-        Call SetButtonStatus()
+        SetButtonStatus()
     End Sub
 
 
     Private Sub atSettingItems_SelectedIndexChanged(sender As Object, e As EventArgs) Handles atSettingItems.SelectedIndexChanged
-        Call SetButtonStatus()
+        SetButtonStatus()
     End Sub
 
 
@@ -252,7 +252,7 @@ Partial Public Class frmMain
     Private Sub atSettingItems_DoubleClick(sender As Object, e As EventArgs) Handles atSettingItems.DoubleClick
         ' Reuses the launch handler, so double-click relies on its Try block rather than on
         ' the button state.
-        btnXLaunch_Click(Nothing, Nothing)
+        btnxExecute_Click(Nothing, Nothing)
     End Sub
 
 
@@ -349,7 +349,7 @@ Partial Public Class frmMain
 
 
     ''' <summary>
-    ''' Intialize Control Panel
+    ''' Initialize Control Panel
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub InitControlPanel()
@@ -372,7 +372,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub chkNoControlPanel_CheckedChanged(sender As Object, e As EventArgs) Handles cbNoControlPanel.CheckedChanged
+    Private Sub cbNoControlPanel_CheckedChanged(sender As Object, e As EventArgs) Handles cbNoControlPanel.CheckedChanged
         If cbNoControlPanel.Checked Then
             SuperTabControlPanel1.Enabled = False
             livControlPanel.Enabled = False
@@ -395,7 +395,7 @@ Partial Public Class frmMain
         ' does not write it again.
         If initFinished Then
             objCPM.NoControlPanel = cbNoControlPanel.Checked
-            ShowHelpTip.ToastNotification(Me, [NoControlPanelMessage], 5000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
+            ShowHelpTip.ToastNotification(Me, NoControlPanelMessage, 5000, DevComponents.DotNetBar.eToastPosition.MiddleCenter)
         End If
     End Sub
 
@@ -451,10 +451,10 @@ Partial Public Class frmMain
             ' For a red entry the button offers "Add", otherwise "Block"; the Tag carries that
             ' mode for the click handler.
             If livControlPanel.SelectedItems(0).BackColor = Color.Red Then
-                btnXHideCP.Text = [LinkText]
+                btnXHideCP.Text = UnhideCPButtonText
                 btnXHideCP.Tag = "Add"
             Else
-                btnXHideCP.Text = [HideCPButtonText]
+                btnXHideCP.Text = HideCPButtonText
                 btnXHideCP.Tag = "Block"
             End If
         Else
@@ -481,7 +481,7 @@ Partial Public Class frmMain
         ' The message text must contain "''", which is replaced by the quoted item name, for
         ' example "Delete ''?" becomes "Delete 'Services'?". The Delete button is enabled only
         ' when an item is selected, so SelectedItems(0) exists.
-        If MessageBox.Show([DeleteConfirmMessage].Replace("''", "'" & livControlPanel.SelectedItems(0).Text & "'"), appTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
+        If MessageBox.Show(DeleteConfirmMessage.Replace("''", "'" & livControlPanel.SelectedItems(0).Text & "'"), appTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
             '  delete item here
 
 
@@ -492,7 +492,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub bitAdvancedUserAccounts_Click(sender As Object, e As EventArgs) Handles biAdvancedUserAccounts.Click
+    Private Sub biAdvancedUserAccounts_Click(sender As Object, e As EventArgs) Handles biAdvancedUserAccounts.Click
         objCPM.AddCPApplets("{7A9D77BD-5403-11d2-8785-2E0420524153}", DirectCast(sender, ButtonItem).Text, "Microsoft.AdvancedUserAccounts", "{D20EA4E1-3957-11d2-A40B-0C5020524153}", "{60632754-c523-4b62-b45c-4172da012619}", "%SystemDrive%\Windows\SKB\advanc................")
 
 

@@ -53,7 +53,7 @@ Partial Public Class frmMain
                             ' unlisted page is greyed. So the greyed pages are the ones users will
                             ' not see.
                             If rbHide.Checked Then
-                                strNodeStatus = ConfirmText
+                                strNodeStatus = HideText
                                 SetAdvTree.SetNodeAsDisabledElementStyle(rootNode)
                             Else
                                 strNodeStatus = ShowOnlyText

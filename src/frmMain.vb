@@ -11,31 +11,25 @@ Partial Public Class frmMain
 
     Private initFinished As Boolean
 
-    ''' <summary>
-    ''' Keys.F has the value 70, so ChrW gives "F" and the default text reads "ControlFind".
-    ''' </summary>
-    Private ConfirmText As String = "Control" + ChrW(Keys.F) + "ind"
+    Private HideText As String = "ControlFind"
     Private ShowOnlyText As String = "Hide unwanted items"
     Private ApplyText As String = "Unauthorized"
-    Private ErrorText As String = "ms-settings:network-wifisettings"
+    Private HideAppliedMessage As String = "ms-settings:network-wifisettings"
     Private ShowOnlyAppliedMessage As String = "ms-settings:privacy-automaticfiledownloads"
-    Private InfoText As String = "This change has been made by the system administrator."
-    Private CancelText As String = "Unauthorized"
+    Private RestoreConfirmMessage As String = "This change has been made by the system administrator."
+    Private RestoredMessage As String = "Unauthorized"
     Private NoControlPanelMessage As String = "This program has been blocked by the system administrator. For more information, contact your system administrator."
     Private HideCPButtonText As String = "Hide"
-    Private LinkText As String = "Slow down Website - Microsoft Community"
+    Private UnhideCPButtonText As String = "Slow down Website - Microsoft Community"
     Private DeleteConfirmMessage As String = "Settings"
     Private HelpTipText As String = "You have tried to hide certain Settings pages from Standard Users. These unwanted pages will only be hidden in the tree view of Settings. To completely disable a certain Settings page for all users, please use Local Group Policy Editor or Registry Editor. If you are using Windows 10 Home, you can only use Registry Editor." + vbCrLf + vbCrLf +
                                        "Also, you can hide or show the Access to the Control Panel and PC Settings. To do this, the Control Panel and the Settings have to be disabled for all users by policy. You should use Local Group Policy Editor or Registry Editor instead - google it."
-    Private FooterText As String = "Exit"
+    Private ShortcutCreatedMessage As String = "Exit"
 
     Private makePriFile As String = Application.StartupPath + "\makepri.exe"
     Private tempXML As String = Application.StartupPath + "\Settings.xml"
     Private regKey As String = "SYSTEM\MAIN\MENU\SHOW"
-    ''' <summary>
-    ''' Keys.W has the value 87, so the value name is "W".
-    ''' </summary>
-    Private valueName As String = ChrW(Keys.W)
+    Private valueName As String = "W"
     Private xmlDoc As New Xml.XmlDocument
     Private listURI As List(Of String)
     Private objCPM As New ControlPanelManager
@@ -145,19 +139,19 @@ Partial Public Class frmMain
             ComponentUpdateLangText(btnXOpenCP, MH_OpenCtrlPnl)
 
             '在 frmMain.vb 中要使用的字串
-            StringUpdateLangText(ConfirmText, US_Find)
+            StringUpdateLangText(HideText, US_Find)
             StringUpdateLangText(ShowOnlyText, AL_AllItemsIn)
             StringUpdateLangText(ApplyText, M_Unauth)
-            StringUpdateLangText(ErrorText, S_WiFi)
+            StringUpdateLangText(HideAppliedMessage, S_WiFi)
             StringUpdateLangText(ShowOnlyAppliedMessage, S_AutoDownloads)
-            StringUpdateLangText(InfoText, M_Changes)
-            StringUpdateLangText(CancelText, M_Unauth)
+            StringUpdateLangText(RestoreConfirmMessage, M_Changes)
+            StringUpdateLangText(RestoredMessage, M_Unauth)
             StringUpdateLangText(NoControlPanelMessage, M_Blocked)
             StringUpdateLangText(HideCPButtonText, AL_Hide)
-            StringUpdateLangText(LinkText, AL_Cancel)
+            StringUpdateLangText(UnhideCPButtonText, AL_Cancel)
             StringUpdateLangText(DeleteConfirmMessage, MN_Tip_Advice)
             StringUpdateLangText(HelpTipText, msgSiteOptions)
-            StringUpdateLangText(FooterText, US_Exit)
+            StringUpdateLangText(ShortcutCreatedMessage, US_Exit)
         End If
     End Sub
 
@@ -252,18 +246,17 @@ Partial Public Class frmMain
         Dim winPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Windows) + "\SystemResources\Windows.UI.SettingsAppThreshold"
         ' The resource file for the installed OS culture is tried first. If it is missing, the
         ' first .pri whose name starts with the same prefix is used instead.
-        Dim ofc As String = W10MPCL.DetectWindowsVersion.GetInstalledOSCulture
-        Dim resorucefile As String = winPath + "\Windows.UI.SettingsAppThreshold." + ofc + ".pri"
-        If Not File.Exists(resorucefile) Then
+        Dim resourceFile As String = winPath + "\Windows.UI.SettingsAppThreshold." + W10MPCL.DetectWindowsVersion.GetInstalledOSCulture + ".pri"
+        If Not File.Exists(resourceFile) Then
             For Each pri As String In Directory.GetFiles(winPath, "*.pri")
                 If Path.GetFileName(pri).StartsWith("Windows.UI.SettingsAppThreshold") Then
-                    resorucefile = pri
+                    resourceFile = pri
                     Exit For
                 End If
             Next
         End If
 
-        If resorucefile <> "" Then
+        If resourceFile <> "" Then
             Using pProcess As New Process()
             pProcess.StartInfo.UseShellExecute = False
             pProcess.StartInfo.RedirectStandardOutput = True
@@ -271,7 +264,7 @@ Partial Public Class frmMain
             pProcess.StartInfo.FileName = makePriFile
             ' The paths are wrapped in quotes because the startup folder may contain spaces. The
             ' /o switch lets the dump overwrite a Settings.xml left by an earlier run.
-            pProcess.StartInfo.Arguments = "dump /if " + Chr(34) + resorucefile + Chr(34) + " /of " + Chr(34) + tempXML + Chr(34) + " /dt detailed /o"
+            pProcess.StartInfo.Arguments = "dump /if " + Chr(34) + resourceFile + Chr(34) + " /of " + Chr(34) + tempXML + Chr(34) + " /dt detailed /o"
             pProcess.Start()
             ' ProcessXML loads tempXML right after this returns, so the dump must finish first.
             pProcess.WaitForExit()
@@ -287,7 +280,7 @@ Partial Public Class frmMain
         '讀取檔案到二進位資料
         Dim allData As Byte() = IO.File.ReadAllBytes(Environment.GetFolderPath(Environment.SpecialFolder.Windows) + "\ImmersiveControlPanel\Settings.Data")
 
-        'serach 關鍵字，"ms-settings:"
+        'search 關鍵字，"ms-settings:"
         Dim charm As Byte = Asc("m"c)
         Dim chars As Byte = Asc("s"c)
         Dim null As Byte = 0
