@@ -4,15 +4,13 @@ Partial Public Class frmMain
 
     Public Class ControlPanelManager
         Public Sub GetAllItems(ByVal ListViewName As ListView, ByVal ImageListName As ImageList)
-            Dim cp1 As Boolean
+            Dim blnHidden As Boolean
             ' An item that can't be read is skipped with its error shown, and the listing goes
             ' on; an error reading the NameSpace key itself is shown and ends the listing.
             Try
                 Using CPAppletsKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(My.Resources.Control_Panel_Applet_Location)
                 If CPAppletsKey IsNot Nothing Then
-                    Dim ReadKey As String()
-                    ReadKey = CPAppletsKey.GetSubKeyNames()
-                    For Each vaLue As String In ReadKey
+                    For Each ClassID As String In CPAppletsKey.GetSubKeyNames()
                         Try
                         ' The nine slots become the ListView columns in this order: 0 display
                         ' name, 1 GUID, 2 InfoTip, 3 LocalizedString, 4 ApplicationName, 5
@@ -21,35 +19,33 @@ Partial Public Class frmMain
                         Dim CPApplet(8) As String
                         ' Only subkeys whose names pass IsGUID are read. Other names are
                         ' ignored.
-                        If W10MPCL.MyClsRegex.IsGUID(vaLue) Then
-                            CPApplet(1) = vaLue
-                            Using CPAppletKey As Microsoft.Win32.RegistryKey = CPAppletsKey.OpenSubKey(vaLue)
+                        If W10MPCL.MyClsRegex.IsGUID(ClassID) Then
+                            CPApplet(1) = ClassID
+                            Using CPAppletKey As Microsoft.Win32.RegistryKey = CPAppletsKey.OpenSubKey(ClassID)
                             If CPAppletKey IsNot Nothing Then
                                 Dim ClassTitle As String = CPAppletKey.GetValue("", "").ToString
                                 ' An entry with an empty default value is skipped, even if its
                                 ' CLSID key holds data.
                                 If ClassTitle <> "" Then
-                                    Using CPAppletKey1 As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(My.Resources.CLSID + vaLue)
-                                    If CPAppletKey1 IsNot Nothing Then
-                                        If CPAppletKey1 IsNot Nothing Then
-                                            CPApplet(2) = CPAppletKey1.GetValue("InfoTip", "").ToString
-                                            CPApplet(3) = CPAppletKey1.GetValue("LocalizedString", "").ToString
-                                            CPApplet(4) = CPAppletKey1.GetValue("System.ApplicationName", "").ToString
-                                            cp1 = HideCPApplet(CPApplet(4))
+                                    Using CPAppletClassKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(My.Resources.CLSID + ClassID)
+                                    If CPAppletClassKey IsNot Nothing Then
+                                        CPApplet(2) = CPAppletClassKey.GetValue("InfoTip", "").ToString
+                                        CPApplet(3) = CPAppletClassKey.GetValue("LocalizedString", "").ToString
+                                        CPApplet(4) = CPAppletClassKey.GetValue("System.ApplicationName", "").ToString
+                                        blnHidden = HideCPApplet(CPApplet(4))
 
-                                            CPApplet(5) = CPAppletKey1.GetValue("System.ControlPanel.Category", "").ToString
-                                            CPApplet(6) = CPAppletKey1.GetValue("ShowInEnterpriseView", "").ToString
-                                            Using CPAppletKey_Icon As Microsoft.Win32.RegistryKey = CPAppletKey1.OpenSubKey("DefaultIcon")
-                                            If CPAppletKey_Icon IsNot Nothing Then
-                                                CPApplet(7) = CPAppletKey_Icon.GetValue("", "").ToString
-                                            End If
-                                            End Using
-                                            Using CPAppletKeyCLocation As Microsoft.Win32.RegistryKey = CPAppletKey1.OpenSubKey("CLSID")
-                                            If CPAppletKeyCLocation IsNot Nothing Then
-                                                CPApplet(8) = CPAppletKeyCLocation.GetValue("", "").ToString
-                                            End If
-                                            End Using
+                                        CPApplet(5) = CPAppletClassKey.GetValue("System.ControlPanel.Category", "").ToString
+                                        CPApplet(6) = CPAppletClassKey.GetValue("ShowInEnterpriseView", "").ToString
+                                        Using CPAppletIconKey As Microsoft.Win32.RegistryKey = CPAppletClassKey.OpenSubKey("DefaultIcon")
+                                        If CPAppletIconKey IsNot Nothing Then
+                                            CPApplet(7) = CPAppletIconKey.GetValue("", "").ToString
                                         End If
+                                        End Using
+                                        Using CPAppletCommandKey As Microsoft.Win32.RegistryKey = CPAppletClassKey.OpenSubKey("CLSID")
+                                        If CPAppletCommandKey IsNot Nothing Then
+                                            CPApplet(8) = CPAppletCommandKey.GetValue("", "").ToString
+                                        End If
+                                        End Using
                                         If CPApplet(3) <> "" AndAlso CPApplet(3).StartsWith(My.Resources.At) Then
                                             CPApplet(0) = GetResourceStringFromFile.GetResourceFromIndirectString(CPApplet(3))
                                         End If
@@ -73,9 +69,9 @@ Partial Public Class frmMain
                                         ' throws and the item is skipped with its error shown.
                                         ' An item without an icon keeps the default
                                         ' ImageIndex.
-                                        Dim RE() As String = W10MPCL.MyClsIcon.SplitPathIndex(CPApplet(7))
-                                        If RE.Length = 2 Then
-                                            Dim ico As Icon = W10MPCL.MyClsIcon.ExtractSpecifiedSizeIconByDPI(RE(0), Convert.ToInt32(RE(1)), 32)
+                                        Dim IconPathIndex() As String = W10MPCL.MyClsIcon.SplitPathIndex(CPApplet(7))
+                                        If IconPathIndex.Length = 2 Then
+                                            Dim ico As Icon = W10MPCL.MyClsIcon.ExtractSpecifiedSizeIconByDPI(IconPathIndex(0), Convert.ToInt32(IconPathIndex(1)), 32)
                                             If ico IsNot Nothing Then
                                                 ImageListName.Images.Add(ico)
                                                 ' The new icon is the last image in the list, so its
@@ -84,7 +80,7 @@ Partial Public Class frmMain
                                             End If
                                         End If
                                         ' Items hidden by policy are shown in white on red.
-                                        If cp1 Then
+                                        If blnHidden Then
                                             item.BackColor = Color.Red
                                             item.ForeColor = Color.White
                                         End If
@@ -108,22 +104,20 @@ Partial Public Class frmMain
 
         ''' <summary>
         ''' Returns the first comma-separated category, for example "3,8" gives "3". An empty
-        ''' value gives My.Resources.Others, and My.Resources.Mixed is mapped to
-        ''' My.Resources.Others1.
+        ''' value and My.Resources.NoCategory give My.Resources.Others.
         ''' </summary>
         Private Function GetFirstCategory(ByVal Category As String) As String
-            Dim n As String = My.Resources.Others
+            Dim Group As String = My.Resources.Others
             If Category <> "" Then
-                Dim cg1 As String = Category.Split(","c)(0)
-                If cg1 <> "" Then
-                    n = cg1
-                    If n = My.Resources.Mixed Then
-                        n = My.Resources.Others1
+                Dim FirstCategory As String = Category.Split(","c)(0)
+                If FirstCategory <> "" Then
+                    Group = FirstCategory
+                    If Group = My.Resources.NoCategory Then
+                        Group = My.Resources.Others
                     End If
-                    Return n
                 End If
             End If
-            Return n
+            Return Group
         End Function
 
 
@@ -132,7 +126,7 @@ Partial Public Class frmMain
                 ' A hidden item is not launched by name. It falls back to its command line,
                 ' and an item with neither does nothing.
                 If ApplicationName <> "" AndAlso Not Hidden Then
-                    Process.Start(Environment.SystemDirectory + My.Resources.Bcl, My.Resources.ControlPanel + ApplicationName)
+                    Process.Start(Environment.SystemDirectory + My.Resources.ControlExe, My.Resources.NameSwitch + ApplicationName)
                 ElseIf CommandLine <> "" Then
                     Shell(CommandLine)
                 End If
@@ -145,16 +139,15 @@ Partial Public Class frmMain
             Get
                 Try
                     Using PolicyKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies)
-                    ' The per-user list is consulted only when the Control_Panel flag under
+                    ' The per-user list is consulted only when the DisallowCPL flag under
                     ' Policies equals My.Resources._1. Otherwise every item reads as not
                     ' hidden.
-                    If PolicyKey IsNot Nothing AndAlso PolicyKey.GetValue(My.Resources.Control_Panel, "").ToString = My.Resources._1 Then
-                        Using CPLKey As Microsoft.Win32.RegistryKey = PolicyKey.OpenSubKey(My.Resources.Control_Panel)
-                        Dim vaLueNames As String() = CPLKey.GetValueNames()
-                        For Each vaLueName As String In vaLueNames
+                    If PolicyKey IsNot Nothing AndAlso PolicyKey.GetValue(My.Resources.DisallowCPL, "").ToString = My.Resources._1 Then
+                        Using CPLKey As Microsoft.Win32.RegistryKey = PolicyKey.OpenSubKey(My.Resources.DisallowCPL)
+                        For Each ValueName As String In CPLKey.GetValueNames()
                             ' Names are matched without regard to case. A missing list key
                             ' throws, and the catch turns that into False.
-                            If CPLKey.GetValue(vaLueName, "").ToString.ToLower = ApplicationName.ToLower Then
+                            If CPLKey.GetValue(ValueName, "").ToString.ToLower = ApplicationName.ToLower Then
                                 Return True
                             End If
                         Next
@@ -168,37 +161,32 @@ Partial Public Class frmMain
             End Get
             Set(value As Boolean)
                 Try
-                    Using PolicyKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies + My.Resources.Control_Panel)
-                    If PolicyKey IsNot Nothing Then
+                    Using CPLKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies + My.Resources.DisallowCPL)
+                    If CPLKey IsNot Nothing Then
                         If value Then
                             ' The new value name starts at count + 1 and moves up until it is
                             ' unused. For example, with names "1", "2" and "4", it tries 4 and
                             ' then uses 5.
-                            Dim NewSubkeyCounts As Int32 = PolicyKey.GetValueNames().Length + 1
-                            While PolicyKey.GetValue(NewSubkeyCounts.ToString()) IsNot Nothing
-                                NewSubkeyCounts += 1
+                            Dim NewValueNumber As Int32 = CPLKey.GetValueNames().Length + 1
+                            While CPLKey.GetValue(NewValueNumber.ToString()) IsNot Nothing
+                                NewValueNumber += 1
                             End While
-                            Dim NewSubKey As String = NewSubkeyCounts.ToString()
-                            PolicyKey.SetValue(NewSubKey, ApplicationName)
-                            Using CPLKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies, True)
-                            If CPLKey IsNot Nothing Then
+                            CPLKey.SetValue(NewValueNumber.ToString(), ApplicationName)
+                            Using PolicyKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(My.Resources.Software_Microsoft_Windows + My.Resources.CurrentVersion + My.Resources.Policies, True)
+                            If PolicyKey IsNot Nothing Then
                                 ' The flag is written as a DWORD 1 so that the getter starts
                                 ' reading the list.
-                                CPLKey.SetValue(My.Resources.Control_Panel, 1)
+                                PolicyKey.SetValue(My.Resources.DisallowCPL, 1)
                             End If
                             End Using
                         Else
-                            Dim vaLueNames As String() = PolicyKey.GetValueNames()
-                            Dim appletKey As Int32 = 0
-                            While appletKey < vaLueNames.Length
-                                Dim vaLueName As String = vaLueNames(appletKey)
+                            For Each ValueName As String In CPLKey.GetValueNames()
                                 ' Every value matching the name is removed. The flag stays set
                                 ' even when the list becomes empty.
-                                If PolicyKey.GetValue(vaLueName).ToString.ToLower = ApplicationName.ToLower Then
-                                    PolicyKey.DeleteValue(vaLueName, False)
+                                If CPLKey.GetValue(ValueName).ToString.ToLower = ApplicationName.ToLower Then
+                                    CPLKey.DeleteValue(ValueName, False)
                                 End If
-                                appletKey += 1
-                            End While
+                            Next
                         End If
                     End If
                     End Using
@@ -247,8 +235,8 @@ Partial Public Class frmMain
             If CPAppletKey IsNot Nothing Then
                 CPAppletKey.SetValue("", Title)
                 CPAppletKey.SetValue("InfoTip", InfoTip)
-                ' Category is written only when it differs from My.Resources.Empty.
-                If Category <> My.Resources.Empty Then CPAppletKey.SetValue("System.ControlPanel.Category", Category)
+                ' Category is written only when it differs from My.Resources.NoCategory.
+                If Category <> My.Resources.NoCategory Then CPAppletKey.SetValue("System.ControlPanel.Category", Category)
 
                 Using CPAppletIconKey As Microsoft.Win32.RegistryKey = CPAppletKey.CreateSubKey("DefaultIcon")
                 If CPAppletIconKey IsNot Nothing Then
@@ -256,11 +244,11 @@ Partial Public Class frmMain
                 End If
                 End Using
 
-                Using CPAppletLoaction As Microsoft.Win32.RegistryKey = CPAppletKey.CreateSubKey("Shell\Open\command")
-                If CPAppletLoaction IsNot Nothing Then
+                Using CPAppletCommandKey As Microsoft.Win32.RegistryKey = CPAppletKey.CreateSubKey("Shell\Open\command")
+                If CPAppletCommandKey IsNot Nothing Then
                     ' Stored as ExpandString so that environment variables in the command
                     ' expand when it runs.
-                    CPAppletLoaction.SetValue("", CommandLine, Microsoft.Win32.RegistryValueKind.ExpandString)
+                    CPAppletCommandKey.SetValue("", CommandLine, Microsoft.Win32.RegistryValueKind.ExpandString)
                 End If
                 End Using
 
