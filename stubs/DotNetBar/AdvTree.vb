@@ -234,7 +234,7 @@ Namespace DevComponents.AdvTree
                 End If
             End If
             SelectedNode = n
-            If e.Clicks = 1 Then RaiseEvent NodeClick(Me, New TreeNodeMouseEventArgs(n, e.Button))
+            If e.Clicks = 1 Then RaiseEvent NodeClick(Me, New TreeNodeMouseEventArgs(n))
         End Sub
 
         Private Shared Sub ToggleCheck(n As Node)

@@ -36,15 +36,7 @@ Namespace DevComponents.DotNetBar
     End Enum
 
     Public Enum eToastPosition
-        TopLeft
-        TopCenter
-        TopRight
-        MiddleLeft
         MiddleCenter
-        MiddleRight
-        BottomLeft
-        BottomCenter
-        BottomRight
     End Enum
 
     ' A named set of looks; only TextColor is used in drawing (the text colour of a tree node).

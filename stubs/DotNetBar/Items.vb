@@ -19,7 +19,6 @@ Namespace DevComponents.DotNetBar
 
         Public Property Name As String = ""
         Public Property GlobalItem As Boolean = True
-        Public Property Tag As Object
 
         Public Property Text As String
             Get

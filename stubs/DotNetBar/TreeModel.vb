@@ -18,10 +18,6 @@ Namespace DevComponents.AdvTree
 
         Public Property Tag As Object
 
-        Public Sub New()
-            Me.New("")
-        End Sub
-
         Public Sub New(text As String)
             _cells = New CellCollection(Me)
             _cells.Add(New Cell(text))
@@ -155,9 +151,6 @@ Namespace DevComponents.AdvTree
 
     Public Class Cell
         Private _text As String = ""
-
-        Public Sub New()
-        End Sub
 
         Public Sub New(text As String)
             _text = If(text, "")
@@ -386,13 +379,11 @@ Namespace DevComponents.AdvTree
     Public Class TreeNodeMouseEventArgs
         Inherits EventArgs
 
-        Public Sub New(node As Node, button As MouseButtons)
+        Public Sub New(node As Node)
             Me.Node = node
-            Me.Button = button
         End Sub
 
         Public ReadOnly Property Node As Node
-        Public ReadOnly Property Button As MouseButtons
     End Class
 
 End Namespace

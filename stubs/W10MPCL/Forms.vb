@@ -23,7 +23,7 @@ Namespace W10MPCL
 
         Private Const ToastName As String = "ToastNotification"
 
-        ''' <summary>Shows Text over the form at Position (a newer toast replaces an older one) and removes it after Milliseconds.</summary>
+        ''' <summary>Shows Text in the middle of the form (a newer toast replaces an older one) and removes it after Milliseconds.</summary>
         Public Shared Sub ToastNotification(Owner As Form, Text As String, Milliseconds As Integer, Position As DevComponents.DotNetBar.eToastPosition)
             For Each old As Control In Owner.Controls.Find(ToastName, False)
                 Owner.Controls.Remove(old)
@@ -35,10 +35,7 @@ Namespace W10MPCL
             Dim maxWidth As Integer = Math.Max(50, Owner.ClientSize.Width - 2 * margin)
             Dim textSize As Size = TextRenderer.MeasureText(Text, Owner.Font, New Size(maxWidth - 20, 0), TextFormatFlags.WordBreak)
             lbl.Size = New Size(Math.Min(maxWidth, textSize.Width + 20), textSize.Height + 20)
-            Dim pos As String = Position.ToString()
-            Dim x As Integer = If(pos.EndsWith("Left"), margin, If(pos.EndsWith("Right"), Owner.ClientSize.Width - lbl.Width - margin, (Owner.ClientSize.Width - lbl.Width) \ 2))
-            Dim y As Integer = If(pos.StartsWith("Top"), margin, If(pos.StartsWith("Bottom"), Owner.ClientSize.Height - lbl.Height - margin, (Owner.ClientSize.Height - lbl.Height) \ 2))
-            lbl.Location = New Point(x, y)
+            lbl.Location = New Point((Owner.ClientSize.Width - lbl.Width) \ 2, (Owner.ClientSize.Height - lbl.Height) \ 2)
             Owner.Controls.Add(lbl)
             lbl.BringToFront()
             Dim timer As New Timer With {.Interval = Math.Max(1, Milliseconds)}
