@@ -38,8 +38,8 @@ Partial Public Class frmMain
                 Dim strDisplayName As String = GetDisplayName(strMapSubtreeName)
                 ' Pages with no localized name are skipped.
                 If strDisplayName <> "" Then
-                    Dim rootNode As New Node(strDisplayName)
-                    rootNode.Cells.Add(New Cell(UriElement))  ' add cell text: setting path
+                    Dim pageNode As New Node(strDisplayName)
+                    pageNode.Cells.Add(New Cell(UriElement))  ' add cell text: setting path
                     Dim strNodeStatus As String = ""
                     ' With no registry value every page stays unchecked, with an empty status and
                     ' nothing greyed.
@@ -48,53 +48,53 @@ Partial Public Class frmMain
                         ' stripped of its prefix and lowercased here too; Contains is
                         ' case-sensitive and would otherwise miss entries.
                         If listAdminHider.Contains(UriElement.Replace(StringPool.ReadString(475), "").ToLower) Then
-                            rootNode.Checked = True
+                            pageNode.Checked = True
                             ' In hide mode a listed page is greyed, and in show-only mode an
                             ' unlisted page is greyed. So the greyed pages are the ones users will
                             ' not see.
                             If rbHide.Checked Then
                                 strNodeStatus = HideText
-                                SetAdvTree.SetNodeAsDisabledElementStyle(rootNode)
+                                SetAdvTree.SetNodeAsDisabledElementStyle(pageNode)
                             Else
                                 strNodeStatus = ShowOnlyText
                             End If
                         Else
                             If rbShowOnly.Checked Then
-                                SetAdvTree.SetNodeAsDisabledElementStyle(rootNode)
+                                SetAdvTree.SetNodeAsDisabledElementStyle(pageNode)
                             End If
                         End If
                     End If
-                    rootNode.Cells.Add(New Cell(strNodeStatus))  ' add cell text: setting status
-                    rootNode.CheckBoxVisible = True
-                    FormSetting.SetAdvTreeNodeHeight(rootNode)
+                    pageNode.Cells.Add(New Cell(strNodeStatus))  ' add cell text: setting status
+                    pageNode.CheckBoxVisible = True
+                    FormSetting.SetAdvTreeNodeHeight(pageNode)
                     ' A page whose group matches none of these keys is built but never added, so
                     ' it does not appear in the tree.
                     If strGroup = StringPool.ReadString(1159) Then
-                        rootSessionMgr.Nodes.Add(rootNode)
+                        rootSessionMgr.Nodes.Add(pageNode)
                     ElseIf strGroup = StringPool.ReadString(1172) Then
-                        rootSmartScreen.Nodes.Add(rootNode)
+                        rootSmartScreen.Nodes.Add(pageNode)
                     ElseIf strGroup = StringPool.ReadString(1185) Then
-                        rootCredentialsDelegation.Nodes.Add(rootNode)
+                        rootCredentialsDelegation.Nodes.Add(pageNode)
                     ElseIf strGroup = StringPool.ReadString(1196) Then
-                        rootLocationProviderAdm.Nodes.Add(rootNode)
+                        rootLocationProviderAdm.Nodes.Add(pageNode)
                     ElseIf strGroup = StringPool.ReadString(1211) Then
-                        rootCredentialProviders.Nodes.Add(rootNode)
+                        rootCredentialProviders.Nodes.Add(pageNode)
                     ElseIf strGroup = StringPool.ReadString(1242) Then
-                        rootEAP.Nodes.Add(rootNode)
+                        rootEAP.Nodes.Add(pageNode)
                     ElseIf strGroup = StringPool.ReadString(1251) Then
-                        rootCertProp.Nodes.Add(rootNode)
+                        rootCertProp.Nodes.Add(pageNode)
                     ElseIf strGroup = StringPool.ReadString(1266) Then
-                        rootAttachmentManager.Nodes.Add(rootNode)
+                        rootAttachmentManager.Nodes.Add(pageNode)
                     ElseIf strGroup = StringPool.ReadString(1275) Then
-                        rootIntlRegionalAndLanguageOptions.Nodes.Add(rootNode)
+                        rootIntlRegionalAndLanguageOptions.Nodes.Add(pageNode)
                     ElseIf strGroup = StringPool.ReadString(1284) Then
-                        rootASR.Nodes.Add(rootNode)
+                        rootASR.Nodes.Add(pageNode)
                     ElseIf strGroup = StringPool.ReadString(1309) Then
-                        rootInternetExplorer.Nodes.Add(rootNode)
+                        rootInternetExplorer.Nodes.Add(pageNode)
                     ElseIf strGroup = StringPool.ReadString(1322) Then
-                        rootCredUI.Nodes.Add(rootNode)
+                        rootCredUI.Nodes.Add(pageNode)
                     ElseIf strGroup = StringPool.ReadString(1337) Then
-                        rootDOT3SVC.Nodes.Add(rootNode)
+                        rootDOT3SVC.Nodes.Add(pageNode)
                     End If
                 End If
             End If
